@@ -1,0 +1,19 @@
+''' <summary>
+''' Adds nothing to ApplicationException, so handlers tell it apart by type alone.
+''' </summary>
+Public Class PasswordFoundException
+    Inherits ApplicationException
+
+    Sub New()
+        MyBase.New()
+    End Sub
+
+    Sub New(ByVal message As String)
+        MyBase.New(message)
+    End Sub
+
+    Sub New(ByVal message As String, ByVal inner As Exception)
+        MyBase.New(message, inner)
+    End Sub
+
+End Class

@@ -263,6 +263,27 @@ Public Class Tools
     End Function
 
     ''' <summary>
+    ''' The settings file: under appdata on Windows (the folder is created), beside the executable on
+    ''' Linux.
+    ''' </summary>
+    Public Function GetSettingsFilePath() As String
+        Dim _settings_file_path As String
+        If Not isLinux() = True Then
+            _settings_file_path = System.IO.Path.Combine(Environment.GetEnvironmentVariable("appdata"), "SFDL.NET")
+
+            If Not IO.Directory.Exists(_settings_file_path) Then
+                IO.Directory.CreateDirectory(_settings_file_path)
+            End If
+            ' This points to settings.xml inside the folder ensured just above.
+            _settings_file_path = System.IO.Path.Combine(Environment.GetEnvironmentVariable("appdata"), "SFDL.NET\settings.xml")
+        Else
+            ' On Linux the file sits next to the executable instead of under appdata.
+            _settings_file_path = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "settings.xml")
+        End If
+        Return _settings_file_path
+    End Function
+
+    ''' <summary>
     ''' Both paths are made absolute, have trailing separators trimmed and exactly one appended,
     ''' then are compared as case-insensitive prefixes. For example, "C:\dl2" is not inside "C:\dl",
     ''' but the base itself counts as inside. Empty input resolves to the current directory.

@@ -426,7 +426,7 @@ Public Class ctrFTPClient
         Dim _fi As System.IO.FileInfo
         If System.IO.File.Exists(_dowload_local_filename) Then
             _fi = New System.IO.FileInfo(_dowload_local_filename)
-            If _settings.GetSetExistingFileHandling = FileAction.ResumeOrCreate Then
+            If _settings.GetSetExistingFileHandling = FileAction.Resume Then
                 ' A local file whose length equals the remote size counts as finished and skips
                 ' the transfer. Any other length is resumed from its current size.
                 If Not _fi.Length = _file_size Then

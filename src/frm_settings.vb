@@ -85,18 +85,7 @@ Public Class frm_settings
         ' Any exception in this block skips every field after it, so those controls keep their
         ' designer defaults.
         Try
-            If Not _tools.isLinux = True Then
-                _settings_file_path = System.IO.Path.Combine(Environment.GetEnvironmentVariable("appdata"), "SFDL.NET")
-
-                If Not IO.Directory.Exists(_settings_file_path) Then
-                    IO.Directory.CreateDirectory(_settings_file_path)
-                End If
-                ' This points to settings.xml inside the folder ensured just above.
-                _settings_file_path = System.IO.Path.Combine(Environment.GetEnvironmentVariable("appdata"), "SFDL.NET\settings.xml")
-            Else
-                ' On Linux the file sits next to the executable instead of under appdata.
-                _settings_file_path = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "settings.xml")
-            End If
+            _settings_file_path = _tools.GetSettingsFilePath
 
             ' check if settings exists
             If Not System.IO.File.Exists(_settings_file_path) Then

@@ -1,9 +1,9 @@
 ''' <summary>
 ''' The program's settings, as frm_settings writes them to settings.xml with Tools.XMLSerialize. A new
-''' instance resumes existing files and downloads one file at a time into the current folder.
+''' instance resumes existing files and downloads one file at a time into the documents folder.
 ''' </summary>
 Public Class Settings
-    Dim DownloadDirectory As String = String.Empty
+    Dim DownloadDirectory As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
     Dim ExistingFileHandling As SFDL.FTP.FTP.FileAction = SFDL.FTP.FTP.FileAction.Resume
     Dim Send2Tray As Boolean = False
     Dim UpdateCheck As Boolean = False

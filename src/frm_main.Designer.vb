@@ -41,7 +41,7 @@ Partial Class frm_main
         Me.ProgBarFullDownload = New System.Windows.Forms.ToolStripProgressBar
         Me.lbl_full_speed = New System.Windows.Forms.ToolStripStatusLabel
         Me.chk_Panel_Header = New System.Windows.Forms.CheckBox
-        Me.MainLayoutPanel = New System.Windows.Forms.FlowLayoutPanel
+        Me.MainLayoutPanel = New System.Windows.Forms.TableLayoutPanel
         Me.OFD_SFDL = New System.Windows.Forms.OpenFileDialog
         Me.bgw_whois = New System.ComponentModel.BackgroundWorker
         Me.MenuStrip1.SuspendLayout()
@@ -163,9 +163,9 @@ Partial Class frm_main
         'MainLayoutPanel
         '
         Me.MainLayoutPanel.AutoScroll = True
+        Me.MainLayoutPanel.ColumnCount = 1
+        Me.MainLayoutPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.MainLayoutPanel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.MainLayoutPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
-        Me.MainLayoutPanel.WrapContents = False
         Me.MainLayoutPanel.Name = "MainLayoutPanel"
         '
         'OFD_SFDL
@@ -214,7 +214,7 @@ Partial Class frm_main
     Friend WithEvents ProgBarFullDownload As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents lbl_full_speed As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents chk_Panel_Header As System.Windows.Forms.CheckBox
-    Friend WithEvents MainLayoutPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents MainLayoutPanel As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents OFD_SFDL As System.Windows.Forms.OpenFileDialog
     Friend WithEvents bgw_whois As System.ComponentModel.BackgroundWorker
 

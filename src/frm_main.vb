@@ -105,8 +105,12 @@ Public Class frm_main
         chk_Panel_Header.Checked = AlleMakierenToolStripMenuItem.Checked
     End Sub
 
+    ''' <summary>
+    ''' Keeps an empty row at the end of the list, which takes the space the rows leave.
+    ''' </summary>
     Private Sub MainLayoutPanel_ControlAdded(ByVal sender As Object, ByVal e As ControlEventArgs) Handles MainLayoutPanel.ControlAdded
         Dim _row As ctrFTPClient = TryCast(e.Control, ctrFTPClient)
+        MainLayoutPanel.RowCount = MainLayoutPanel.Controls.Count + 1
         If _row IsNot Nothing Then
             AddHandler _row.DownloadFinished, AddressOf DownloadFinished
             AddHandler _row.UpdateStatusProgressBarValue, AddressOf UpdateStatusProgressBarValue

@@ -68,6 +68,8 @@ Public Class DownloadTests
                    _main.DownloadStartenToolStripMenuItem.PerformClick()
                    Assert.True(WaitFor(Function() _rows(0).lbl_dl_speed_status.Text = "MD5-Hash OK" And _rows(1).lbl_dl_speed_status.Text = "Abgeschlossen" And
                                                   _rows(2).lbl_dl_speed_status.Text = "MD5-Hash ungleich" And _main.ProgBarFullDownload.Value = 100), _rows(0).lbl_dl_speed_status.Text)
+                   Assert.All(_rows.Take(3), Sub(r) Assert.NotNull(r.pb_status.Image))
+                   Assert.Null(_rows(3).pb_status.Image)
                End Sub)
         For Each _name As String In {"md5ok.bin", "plain.bin", "md5bad.bin"}
             Assert.Equal(ServerBytes(_name), File.ReadAllBytes(Path.Combine(_dir, _name)))

@@ -31,4 +31,10 @@ Public Class ToolsTests
         End If
     End Sub
 
+    <Fact>
+    Public Sub A_new_settings_downloads_into_the_documents_folder()
+        Dim _file As New FileInfo With {.GetSetFileName = "f.bin", .GetSetDirectoryRoot = "/pub", .GetSetDirectoryPath = "/pub"}
+        Assert.Equal(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "f.bin"), New Tools().GetDownloadFilePath(New Settings, "", "container", _file))
+    End Sub
+
 End Class

@@ -46,6 +46,8 @@ Friend Module Ui
                           Catch ex As Exception
                               failure = ex
                           Finally
+                              ' Lets a row's retries that are still unwinding report to a live window.
+                              WaitFor(Function() False, 1)
                               If timer IsNot Nothing Then timer.Dispose()
                               For Each _form As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                   _form.Dispose()

@@ -65,8 +65,9 @@ Public Class frm_main
     ''' </summary>
     Private Sub frm_main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim _args() As String = Environment.GetCommandLineArgs
-        If IO.File.Exists(_tools.GetSettingsFilePath) Then
-            _settings = DirectCast(_tools.XMLDeSerialize(_settings, _tools.GetSettingsFilePath), Settings)
+        Dim _settings_file_path As String = _tools.GetSettingsFilePath
+        If IO.File.Exists(_settings_file_path) Then
+            _settings = DirectCast(_tools.XMLDeSerialize(_settings, _settings_file_path), Settings)
         End If
         If _settings.GetSetClicknLoad Then
             _tools.RegisterSFDLURIHandler(Application.ExecutablePath)

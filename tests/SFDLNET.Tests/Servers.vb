@@ -26,6 +26,8 @@ Friend Module Servers
     ''' <summary>Starts a server process, waits until its port answers, and stops it when the tests end.</summary>
     Friend Function Start(ByVal program As String, ByVal arguments As String, ByVal port As Integer) As Process
         Dim _process As Process = Process.Start(New ProcessStartInfo(program, arguments) With {.UseShellExecute = False, .RedirectStandardError = True})
+        ' The server logs every command; reading it keeps a full pipe from stalling the server.
+        _process.BeginErrorReadLine()
         Dim _stop As EventHandler = Sub() If Not _process.HasExited Then _process.Kill()
         AddHandler AppDomain.CurrentDomain.DomainUnload, _stop
         AddHandler AppDomain.CurrentDomain.ProcessExit, _stop

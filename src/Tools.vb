@@ -306,6 +306,7 @@ Public Class Tools
 
             'Clean up list
             frm_main.MainLayoutPanel.Controls.Clear()
+            frm_main.ToolInfo.DropDownItems.Clear()
 
             ' These resets are repeated in the Catch below, so a failed load ends in the same
             ' state as a fresh one.

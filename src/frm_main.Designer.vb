@@ -35,7 +35,8 @@ Partial Class frm_main
         Me.InfoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
         Me.lbl_max_speed = New System.Windows.Forms.ToolStripLabel
-        Me.txt_max_speed = New System.Windows.Forms.ToolStripTextBox
+        Me.txt_max_speed = New System.Windows.Forms.TextBox
+        Me.ToolLayoutPanel = New System.Windows.Forms.FlowLayoutPanel
         Me.ToolInfo = New System.Windows.Forms.ToolStripDropDownButton
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
         Me.ProgBarFullDownload = New System.Windows.Forms.ToolStripProgressBar
@@ -113,7 +114,8 @@ Partial Class frm_main
         '
         'ToolStrip1
         '
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolInfo, Me.lbl_max_speed, Me.txt_max_speed})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolInfo, Me.lbl_max_speed})
+        Me.ToolStrip1.Dock = System.Windows.Forms.DockStyle.None
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Text = "ToolStrip1"
         '
@@ -127,6 +129,14 @@ Partial Class frm_main
         Me.txt_max_speed.AutoSize = False
         Me.txt_max_speed.Name = "txt_max_speed"
         Me.txt_max_speed.Size = New System.Drawing.Size(60, 25)
+        '
+        'ToolLayoutPanel
+        '
+        Me.ToolLayoutPanel.AutoSize = True
+        Me.ToolLayoutPanel.Controls.Add(Me.ToolStrip1)
+        Me.ToolLayoutPanel.Controls.Add(Me.txt_max_speed)
+        Me.ToolLayoutPanel.Dock = System.Windows.Forms.DockStyle.Top
+        Me.ToolLayoutPanel.Name = "ToolLayoutPanel"
         '
         'ToolInfo
         '
@@ -179,7 +189,7 @@ Partial Class frm_main
         Me.ClientSize = New System.Drawing.Size(884, 461)
         Me.Controls.Add(Me.MainLayoutPanel)
         Me.Controls.Add(Me.chk_Panel_Header)
-        Me.Controls.Add(Me.ToolStrip1)
+        Me.Controls.Add(Me.ToolLayoutPanel)
         Me.Controls.Add(Me.MenuStrip1)
         Me.Controls.Add(Me.StatusStrip1)
         Me.MainMenuStrip = Me.MenuStrip1
@@ -208,7 +218,8 @@ Partial Class frm_main
     Friend WithEvents InfoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents lbl_max_speed As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents txt_max_speed As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents txt_max_speed As System.Windows.Forms.TextBox
+    Friend WithEvents ToolLayoutPanel As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents ToolInfo As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents ProgBarFullDownload As System.Windows.Forms.ToolStripProgressBar

@@ -78,14 +78,17 @@ Public Class DownloadTests
     End Sub
 
     <Fact>
-    Public Sub Download_with_a_login_and_a_speed_limit_takes_its_time()
+    Public Sub Download_with_a_login_and_a_typed_speed_limit_takes_its_time()
         Dim _dir As String = NewDownloadDirectory()
         Dim _container As String = WriteContainer({ServeFile("limited.bin", 600000)}, login:=True)
         Dim _watch As New Stopwatch
         Ui.Run(Sub()
                    Dim _main As frm_main = ShowMain(New Settings With {.GetSetDownloadDirectory = _dir})
                    _main.OpenContainer(_container)
-                   _main.txt_max_speed.Text = "200"
+                   ' Clicked and typed as a user does: under Mono a ToolStripTextBox would not get the keys.
+                   Dim _field As Drawing.Point = _main.txt_max_speed.PointToScreen(New Drawing.Point(5, 5))
+                   Process.Start("xdotool", String.Format("mousemove {0} {1} click 1 sleep 0.5 type 200", _field.X, _field.Y))
+                   Assert.True(WaitFor(Function() _main.txt_max_speed.Text = "200", 5), _main.txt_max_speed.Text)
                    _watch.Start()
                    _main.DownloadStartenToolStripMenuItem.PerformClick()
                    Assert.True(WaitFor(Function() Rows(_main)(0).lbl_dl_speed_status.Text = "Abgeschlossen"), Rows(_main)(0).lbl_dl_speed_status.Text)

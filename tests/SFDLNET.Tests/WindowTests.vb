@@ -103,10 +103,11 @@ Public Class WindowTests
                                   _dialog.txt_password.Text = "geheim"
                                   _dialog.cmd_ok.PerformClick()
                               End Sub
+                   _main.OpenContainer(_plain)
                    _main.OpenContainer(_encrypted)
                    Assert.Equal({"Verschlüsselte SFDL Datei", "Fehler"}, Dialogs)
                    Assert.Equal({"secret.bin"}, Rows(_main).Select(Function(r) r.lbl_file_name.Text))
-                   Assert.Contains("Uploader: tester", _main.ToolInfo.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+                   Assert.Equal({"Uploader: tester", "Beschreibung: Testdateien"}, _main.ToolInfo.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
                    _main.DownloadStartenToolStripMenuItem.PerformClick()
                    Assert.True(WaitFor(Function() Rows(_main)(0).lbl_dl_speed_status.Text = "Abgeschlossen"), Rows(_main)(0).lbl_dl_speed_status.Text)
 

@@ -27,9 +27,9 @@ Public Class Tools
     Public Sub XMLSerialize(ByVal Obj As Object, ByVal FileName As String)
 
         Dim XS As New XmlSerializer(Obj.GetType())
-        Dim FS As New FileStream(FileName, FileMode.Create)
-        XS.Serialize(FS, Obj)
-        FS.Close()
+        Using FS As New FileStream(FileName, FileMode.Create)
+            XS.Serialize(FS, Obj)
+        End Using
 
     End Sub
 
@@ -40,12 +40,9 @@ Public Class Tools
     Public Function XMLDeSerialize(ByVal Obj As Object, ByVal FileName As String) As Object
 
         Dim XS As New XmlSerializer(Obj.GetType())
-        Dim SR As New StreamReader(FileName)
-        Dim O As Object = XS.Deserialize(SR)
-        SR.Close()
-        SR.Dispose()
-
-        Return O
+        Using SR As New StreamReader(FileName)
+            Return XS.Deserialize(SR)
+        End Using
 
     End Function
 
@@ -466,12 +463,11 @@ Public Class Tools
             _HttpWebRequest.Referer = "http://www.google.com/"
             _HttpWebRequest.Timeout = 20000
 
-            Dim _WebResponse As System.Net.WebResponse = _HttpWebRequest.GetResponse()
-            Dim _Stream As System.IO.Stream = _WebResponse.GetResponseStream()
+            Using _WebResponse As System.Net.WebResponse = _HttpWebRequest.GetResponse()
+                Dim _Stream As System.IO.Stream = _WebResponse.GetResponseStream()
 
-            img = Image.FromStream(_Stream)
-            _WebResponse.Close()
-            _WebResponse.Close()
+                img = Image.FromStream(_Stream)
+            End Using
 
         Catch _Exception As Exception
             Console.WriteLine("Exception caught in process: {0}", _Exception.ToString())
@@ -543,20 +539,23 @@ Public Class Tools
             registry_key.SetValue("", "URL:SFDL.NET Protocol Handler")
             ' Windows treats a class key as a URL scheme only if it has this "URL Protocol" value.
             registry_key.SetValue("URL Protocol", "", Microsoft.Win32.RegistryValueKind.String)
+            registry_key.Close()
 
             'Add DefaultIcon content key
             registry_key = My.Computer.Registry.ClassesRoot.CreateSubKey("sfdl\DefaultIcon")
             registry_key.SetValue("", """" + _path + """")
+            registry_key.Close()
 
             'Add DefaultIcon shell key
-            My.Computer.Registry.ClassesRoot.CreateSubKey("sfdl\shell")
-            My.Computer.Registry.ClassesRoot.CreateSubKey("sfdl\shell\open")
+            My.Computer.Registry.ClassesRoot.CreateSubKey("sfdl\shell").Close()
+            My.Computer.Registry.ClassesRoot.CreateSubKey("sfdl\shell\open").Close()
 
             'Add DefaultIcon command key
             registry_key = My.Computer.Registry.ClassesRoot.CreateSubKey("sfdl\shell\open\command")
             ' %1 receives the full sfdl: URI. The quotes keep paths containing spaces as single
             ' arguments.
             registry_key.SetValue("", """" + _path + """ ""%1""", Microsoft.Win32.RegistryValueKind.String)
+            registry_key.Close()
         Catch ex As Exception
             Return False
         End Try
@@ -575,17 +574,16 @@ Public Class Tools
             _HttpWebRequest.UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1)"
             _HttpWebRequest.Timeout = 20000
 
-            Dim _WebResponse As System.Net.WebResponse = _HttpWebRequest.GetResponse()
-            Dim _Stream As System.IO.Stream = _WebResponse.GetResponseStream()
+            Using _WebResponse As System.Net.WebResponse = _HttpWebRequest.GetResponse()
+                Dim _Stream As System.IO.Stream = _WebResponse.GetResponseStream()
 
-            ' A random file name means repeated downloads never overwrite each other.
-            Dim local_file As String = System.IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, System.IO.Path.GetRandomFileName)
-            Dim file As System.IO.FileStream = System.IO.File.OpenWrite(local_file)
-            CopyStream(_Stream, file)
-            _WebResponse.Close()
-            _WebResponse.Close()
-            file.Dispose()
-            Return local_file
+                ' A random file name means repeated downloads never overwrite each other.
+                Dim local_file As String = System.IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, System.IO.Path.GetRandomFileName)
+                Using file As System.IO.FileStream = System.IO.File.OpenWrite(local_file)
+                    CopyStream(_Stream, file)
+                End Using
+                Return local_file
+            End Using
         Catch _Exception As Exception
             MessageBox.Show("SFDL File konnte nicht heruntergeladen werden!" + ControlChars.NewLine + "Orginal URL: " + _url, "ClicknLoad", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return String.Empty

@@ -175,7 +175,7 @@ Public Class ctrFTPClient
             pb_status.Image = My.Resources.DownloadAbort
         End If
     End Sub
-    Private Sub RefreshProgressBar(ByVal value As Integer)
+    Private Sub RefreshProgressBar(ByVal value As Long)
         If Me.InvokeRequired Then
             Me.Invoke(Sub() RefreshProgressBar(value))
         Else
@@ -283,6 +283,7 @@ Public Class ctrFTPClient
     ''' <remarks></remarks>
     Friend Sub Download(ByVal _state As Object)
         Dim _tools As New Tools()
+        Dim _retried As Boolean = False
         Try
             SetUpAndConnect()
             ChangeDirectory()
@@ -368,35 +369,38 @@ Public Class ctrFTPClient
                     Thread.Sleep(3000)
                     ' The retry re-enters Download from inside this Finally block. The nested call
                     ' runs its full sequence, including its own Finally block, before control
-                    ' returns here.
+                    ' returns here, so this call skips the rest below.
                     Download(New Object())
+                    _retried = True
                 Else
                     Debug.WriteLine("Maximale Anzahl an Retries erreicht!")
                 End If
             End If
-            ' The check runs after all retries. The computed hash is lowercased but the supplied
-            ' hash is compared as given, so only a lowercase supplied hash can match.
-            If _tools.isValidMD5(_file_info.GetSetMD5FileHash) And Not _download_stopped Then
-                RefreshLabelwithText("Prüfe MD5-Hash...")
-                If File.Exists(_dowload_local_filename) Then
-                    If String.Equals(_tools.MD5FileHash(_dowload_local_filename).ToString().ToLower, _file_info.GetSetMD5FileHash) Then
-                        RefreshLabelwithText("MD5-Hash OK")
-                        SetPBStatusImage_OK()
+            If Not _retried Then
+                ' The check runs after all retries. The computed hash is lowercased but the supplied
+                ' hash is compared as given, so only a lowercase supplied hash can match.
+                If _tools.isValidMD5(_file_info.GetSetMD5FileHash) And Not _download_stopped Then
+                    RefreshLabelwithText("Prüfe MD5-Hash...")
+                    If File.Exists(_dowload_local_filename) Then
+                        If String.Equals(_tools.MD5FileHash(_dowload_local_filename).ToString().ToLower, _file_info.GetSetMD5FileHash) Then
+                            RefreshLabelwithText("MD5-Hash OK")
+                            SetPBStatusImage_OK()
+                        Else
+                            RefreshLabelwithText("MD5-Hash ungleich")
+                            SetPBStatusImage_Warning()
+                        End If
                     Else
-                        RefreshLabelwithText("MD5-Hash ungleich")
+                        RefreshLabelwithText("Datei konnte nicht gefunden werden")
                         SetPBStatusImage_Warning()
                     End If
-                Else
-                    RefreshLabelwithText("Datei konnte nicht gefunden werden")
-                    SetPBStatusImage_Warning()
                 End If
+                ' This resets the speed shown in the main window for this file, whatever the outcome.
+                RaiseEvent UpdateStatusSpeed(0, _file_info.GetSetFileName)
+                Thread.Sleep(100)
+                _is_running = False
+                ' _download_failed reflects the last attempt made, after any retries.
+                RaiseEvent DownloadFinished(Me, _download_failed)
             End If
-            ' This resets the speed shown in the main window for this file, whatever the outcome.
-            RaiseEvent UpdateStatusSpeed(0, _file_info.GetSetFileName)
-            Thread.Sleep(100)
-            CheckItemEnableDisable(True)
-            ' _download_failed reflects the last attempt made, after any retries.
-            RaiseEvent DownloadFinished(Me, _download_failed)
         End Try
     End Sub
     ''' <summary>

@@ -173,7 +173,7 @@ Public Class frm_main
     End Sub
 
     ''' <summary>
-    ''' A row that retries raises DownloadFinished once per attempt; only the first one counts.
+    ''' Takes the finished row out of the running ones and starts the next waiting rows.
     ''' </summary>
     Private Sub DownloadFinished(ByVal _control As ctrFTPClient, ByVal _failed As Boolean)
         Me.BeginInvoke(Sub()

@@ -129,14 +129,50 @@ Public Class DownloadTests
         Dim _dir As String = NewDownloadDirectory()
         Dim _missing As New FileInfo With {.GetSetFileName = "missing.bin", .GetSetDirectoryRoot = "/pub", .GetSetDirectoryPath = "/pub", .GetSetFileSize = 10}
         Dim _container As String = WriteContainer({_missing, ServeFile("after.bin", 1000)})
+        Dim _finished As Integer = 0
         Ui.Run(Sub()
                    Dim _main As frm_main = ShowMain(New Settings With {.GetSetDownloadDirectory = _dir})
                    _main.OpenContainer(_container)
                    Dim _rows As ctrFTPClient() = Rows(_main)
+                   AddHandler _rows(0).DownloadFinished, Sub(_control, _failed) Threading.Interlocked.Increment(_finished)
                    _main.DownloadStartenToolStripMenuItem.PerformClick()
                    Assert.True(WaitFor(Function() _rows(1).lbl_dl_speed_status.Text = "Abgeschlossen"), _rows(1).lbl_dl_speed_status.Text)
                    Assert.Equal("Datei nicht gefunden", _rows(0).lbl_dl_speed_status.Text)
+                   ' The row reports its end once, after the last retry, and its checkbox stays disabled.
+                   WaitFor(Function() False, 2)
+                   Assert.Equal(1, _finished)
+                   Assert.False(_rows(0).chkActivate.Enabled)
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A_local_file_past_2_GB_is_resumed()
+        Dim _dir As String = NewDownloadDirectory()
+        Dim _size As Long = Integer.MaxValue + 1001L
+        Dim _tail(999) As Byte
+        Call New Random().NextBytes(_tail)
+        Using _server As FileStream = File.Create(Path.Combine(FtpRoot, "pub", "big.bin"))
+            _server.SetLength(_size - 1000)
+            _server.Seek(0, SeekOrigin.End)
+            _server.Write(_tail, 0, 1000)
+        End Using
+        Using _local As FileStream = File.Create(Path.Combine(_dir, "big.bin"))
+            _local.SetLength(_size - 500)
+        End Using
+        Dim _container As String = WriteContainer({New FileInfo With {.GetSetFileName = "big.bin", .GetSetDirectoryRoot = "/pub", .GetSetDirectoryPath = "/pub", .GetSetFileSize = _size}})
+        Ui.Run(Sub()
+                   Dim _main As frm_main = ShowMain(New Settings With {.GetSetDownloadDirectory = _dir, .GetSetExistingFileHandling = FileAction.Resume})
+                   _main.OpenContainer(_container)
+                   _main.DownloadStartenToolStripMenuItem.PerformClick()
+                   Assert.True(WaitFor(Function() Rows(_main)(0).lbl_dl_speed_status.Text = "Abgeschlossen", 20), Rows(_main)(0).lbl_dl_speed_status.Text)
+               End Sub)
+        Dim _got(499) As Byte
+        Using _local As FileStream = File.OpenRead(Path.Combine(_dir, "big.bin"))
+            Assert.Equal(_size, _local.Length)
+            _local.Seek(-500, SeekOrigin.End)
+            _local.Read(_got, 0, 500)
+        End Using
+        Assert.Equal(_tail.Skip(500), _got)
     End Sub
 
     ''' <summary>

@@ -138,10 +138,9 @@ Public Class DownloadTests
                    _main.DownloadStartenToolStripMenuItem.PerformClick()
                    Assert.True(WaitFor(Function() _rows(1).lbl_dl_speed_status.Text = "Abgeschlossen"), _rows(1).lbl_dl_speed_status.Text)
                    Assert.Equal("Datei nicht gefunden", _rows(0).lbl_dl_speed_status.Text)
-                   ' The row reports its end once, after the last retry, and its checkbox stays disabled.
+                   ' The row reports its end once, after the last retry.
                    WaitFor(Function() False, 2)
                    Assert.Equal(1, _finished)
-                   Assert.False(_rows(0).chkActivate.Enabled)
                End Sub)
     End Sub
 

@@ -526,7 +526,7 @@ Public Class Tools
             classes_root_subkeys = My.Computer.Registry.ClassesRoot.GetSubKeyNames
             For count As Integer = 0 To classes_root_subkeys.Length - 1
                 Dim _key As String = classes_root_subkeys(count)
-                If _key.ToString.Equals("sfdl") Then
+                If _key.Equals("sfdl") Then
                     is_installed = True
                 End If
             Next

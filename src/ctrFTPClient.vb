@@ -382,7 +382,7 @@ Public Class ctrFTPClient
                 If _tools.isValidMD5(_file_info.GetSetMD5FileHash) And Not _download_stopped Then
                     RefreshLabelwithText("Prüfe MD5-Hash...")
                     If File.Exists(_dowload_local_filename) Then
-                        If String.Equals(_tools.MD5FileHash(_dowload_local_filename).ToString().ToLower, _file_info.GetSetMD5FileHash) Then
+                        If String.Equals(_tools.MD5FileHash(_dowload_local_filename).ToLower, _file_info.GetSetMD5FileHash) Then
                             RefreshLabelwithText("MD5-Hash OK")
                             SetPBStatusImage_OK()
                         Else

@@ -186,7 +186,7 @@ Public Class ctrFTPClient
             If Not _file_size = 0 Then
                 ' The running total includes any resumed local length, so a resume starts the bar
                 ' part-way. For example, 5,242,880 of 10,485,760 bytes gives 50.
-                res = (((_total_bytes_transfered) / (_file_size)) * 100)
+                res = _total_bytes_transfered / _file_size * 100
                 ProgBarStatus.Value = res
             End If
         End If
